@@ -60,8 +60,10 @@ Public Class ExpressionRootTests
     Public Sub InvokeExpression_ReadsAndWritesTheGivenLocations()
         Dim root As System.Activities.XamlIntegration.ICompiledExpressionRoot = CreateRoot()
         Dim values As System.Collections.Generic.List(Of System.Activities.Location) = Locations(Nothing, "<table/>", Nothing, "Jens Hansen", "Fakturaflow", "Bogført.", Nothing, "<br><table/>")
-        ' The success body's context class is laid out by matching any of its expressions.
+        ' A host matches an expression before invoking it, which lays out its context class: 4
+        ' shares the read-only class with 6, and 7 has the writable one.
         Assert.Equal(4, Match(root, TableText, False, Layout(8)))
+        Assert.Equal(7, Match(root, "out_SuccessBody", True, Layout(8)))
 
         Assert.Equal(SuccessBody("Fakturaflow", "Jens Hansen", "Bogført.", "<br><table/>"), CStr(root.InvokeExpression(6, values)))
         DirectCast(root.InvokeExpression(7, values), System.Activities.Location(Of String)).Value = "written"
