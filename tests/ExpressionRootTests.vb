@@ -10,7 +10,7 @@ Public Class ExpressionRootTests
 
     ' The root as the workflow attaches it.
     Private Shared Function CreateRoot() As System.Activities.XamlIntegration.ICompiledExpressionRoot
-        Return New Namespace_3aa3.MailbodyGeneratorLegacy_Expressions(New Global.MailbodyGeneratorLegacy.MailbodyGeneratorLegacy())
+        Return New Global.MailbodyGeneratorLegacy.MailbodyGeneratorLegacy_Expressions(New Global.MailbodyGeneratorLegacy.MailbodyGeneratorLegacy())
     End Function
 
     ' The first count slots of the layout: 7 for the outer scope, 8 for the inner one.

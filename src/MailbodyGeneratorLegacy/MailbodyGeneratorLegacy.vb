@@ -23,7 +23,7 @@ Public Class MailbodyGeneratorLegacy
 
     Public Sub New()
         Me.Implementation = AddressOf Me.CreateImplementation
-        System.Activities.XamlIntegration.CompiledExpressionInvoker.SetCompiledExpressionRootForImplementation(Me, New Namespace_3aa3.MailbodyGeneratorLegacy_Expressions(Me))
+        System.Activities.XamlIntegration.CompiledExpressionInvoker.SetCompiledExpressionRootForImplementation(Me, New Global.MailbodyGeneratorLegacy.MailbodyGeneratorLegacy_Expressions(Me))
     End Sub
 
     Private Function CreateImplementation() As System.Activities.Activity

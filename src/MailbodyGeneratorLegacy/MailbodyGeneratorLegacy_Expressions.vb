@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Namespace Namespace_3aa3
+Namespace MailbodyGeneratorLegacy
 ''' <summary>
 ''' Maps each workflow expression text to a numbered id and evaluates it through a typed data
 ''' context. The context's properties read workflow variables by position: 0 out_SuccessBody, 1
