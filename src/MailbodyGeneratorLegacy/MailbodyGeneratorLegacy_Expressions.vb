@@ -887,8 +887,8 @@ Public Class MailbodyGeneratorLegacy_Expressions
         End Sub
 
         Friend Function __Expr3GetTree() As System.Linq.Expressions.Expression
-            Dim expressionTreePartForComplexExpression_5C_26c8445147724e14ad8b33e16975ab7a As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() System.Environment.CurrentDirectory
-            Return MyBase.RewriteExpressionTree(expressionTreePartForComplexExpression_5C_26c8445147724e14ad8b33e16975ab7a)
+            Dim expressionTree As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() System.Environment.CurrentDirectory
+            Return MyBase.RewriteExpressionTree(expressionTree)
 
         End Function
 
@@ -921,8 +921,8 @@ Public Class MailbodyGeneratorLegacy_Expressions
         End Sub
 
         Friend Function __Expr12GetTree() As System.Linq.Expressions.Expression
-            Dim expressionTreePartForComplexExpression_5C_f1dbc33d266d4452b73816d74bdc037f As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() System.Environment.CurrentDirectory
-            Return MyBase.RewriteExpressionTree(expressionTreePartForComplexExpression_5C_f1dbc33d266d4452b73816d74bdc037f)
+            Dim expressionTree As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() System.Environment.CurrentDirectory
+            Return MyBase.RewriteExpressionTree(expressionTree)
 
         End Function
 
@@ -1018,8 +1018,8 @@ Public Class MailbodyGeneratorLegacy_Expressions
         End Sub
 
         Friend Function __Expr0GetTree() As System.Linq.Expressions.Expression
-            Dim expressionTreePartForComplexExpression_5C_e4acde9580524bc3bde650610ed9698e As System.Linq.Expressions.Expression(Of System.Func(Of System.Boolean)) = Function() True
-            Return MyBase.RewriteExpressionTree(expressionTreePartForComplexExpression_5C_e4acde9580524bc3bde650610ed9698e)
+            Dim expressionTree As System.Linq.Expressions.Expression(Of System.Func(Of System.Boolean)) = Function() True
+            Return MyBase.RewriteExpressionTree(expressionTree)
 
         End Function
 
@@ -1036,8 +1036,8 @@ Public Class MailbodyGeneratorLegacy_Expressions
         End Function
 
         Friend Function __Expr1GetTree() As System.Linq.Expressions.Expression
-            Dim expressionTreePartForComplexExpression_5C_f1dbc33d266d4452b73816d74bdc037f As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() System.Environment.CurrentDirectory
-            Return MyBase.RewriteExpressionTree(expressionTreePartForComplexExpression_5C_f1dbc33d266d4452b73816d74bdc037f)
+            Dim expressionTree As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() System.Environment.CurrentDirectory
+            Return MyBase.RewriteExpressionTree(expressionTree)
 
         End Function
 
@@ -1055,8 +1055,8 @@ Public Class MailbodyGeneratorLegacy_Expressions
             ' This tree is assembled by hand to match __Expr2Get. Methods, properties and the
             ' field are found by name through reflection, so a renamed member or a changed
             ' signature yields a null MethodInfo here.
-            Dim expressionTreePartForComplexExpression_5C_e5d8aeaf435c4ee08eeb60b0e427b0dd As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = System.Linq.Expressions.Expression.Lambda(Of System.Func(Of System.String))(System.Linq.Expressions.Expression.Call(Nothing, GetType(System.IO.Path).GetMethod("Combine", New System.Type() {GetType(System.String), GetType(System.String)}), New System.Linq.Expressions.Expression() {System.Linq.Expressions.Expression.Property(System.Linq.Expressions.Expression.Property(System.Linq.Expressions.Expression.[New](GetType(System.IO.FileInfo).GetConstructor(New System.Type() {GetType(System.String)}), New System.Linq.Expressions.Expression() {System.Linq.Expressions.Expression.Property(System.Linq.Expressions.Expression.Property(System.Linq.Expressions.Expression.Call(Nothing, GetType(System.Type).GetMethod("GetType", New System.Type() {GetType(System.String)}), New System.Linq.Expressions.Expression() {System.Linq.Expressions.Expression.Constant("MailbodyGeneratorLegacy.MailbodyGeneratorLegacy, MailbodyGeneratorLegacy", GetType(System.String))}), GetType(System.Type).GetMethod("get_Assembly", New System.Type() {})), GetType(System.Reflection.Assembly).GetMethod("get_Location", New System.Type() {}))}), GetType(System.IO.FileInfo).GetMethod("get_Directory", New System.Type() {})), GetType(System.IO.FileSystemInfo).GetMethod("get_FullName", New System.Type() {})), System.Linq.Expressions.Expression.Call(System.Linq.Expressions.Expression.Constant("", GetType(System.String)), GetType(System.String).GetMethod("Replace", New System.Type() {GetType(System.Char), GetType(System.Char)}), New System.Linq.Expressions.Expression() {System.Linq.Expressions.Expression.Constant("\"c, GetType(System.Char)), System.Linq.Expressions.Expression.Field(Nothing, GetType(System.IO.Path).GetField("DirectorySeparatorChar", System.Reflection.BindingFlags.[Static] Or System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance))})}), New System.Linq.Expressions.ParameterExpression(-1) {})
-            Return MyBase.RewriteExpressionTree(expressionTreePartForComplexExpression_5C_e5d8aeaf435c4ee08eeb60b0e427b0dd)
+            Dim expressionTree As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = System.Linq.Expressions.Expression.Lambda(Of System.Func(Of System.String))(System.Linq.Expressions.Expression.Call(Nothing, GetType(System.IO.Path).GetMethod("Combine", New System.Type() {GetType(System.String), GetType(System.String)}), New System.Linq.Expressions.Expression() {System.Linq.Expressions.Expression.Property(System.Linq.Expressions.Expression.Property(System.Linq.Expressions.Expression.[New](GetType(System.IO.FileInfo).GetConstructor(New System.Type() {GetType(System.String)}), New System.Linq.Expressions.Expression() {System.Linq.Expressions.Expression.Property(System.Linq.Expressions.Expression.Property(System.Linq.Expressions.Expression.Call(Nothing, GetType(System.Type).GetMethod("GetType", New System.Type() {GetType(System.String)}), New System.Linq.Expressions.Expression() {System.Linq.Expressions.Expression.Constant("MailbodyGeneratorLegacy.MailbodyGeneratorLegacy, MailbodyGeneratorLegacy", GetType(System.String))}), GetType(System.Type).GetMethod("get_Assembly", New System.Type() {})), GetType(System.Reflection.Assembly).GetMethod("get_Location", New System.Type() {}))}), GetType(System.IO.FileInfo).GetMethod("get_Directory", New System.Type() {})), GetType(System.IO.FileSystemInfo).GetMethod("get_FullName", New System.Type() {})), System.Linq.Expressions.Expression.Call(System.Linq.Expressions.Expression.Constant("", GetType(System.String)), GetType(System.String).GetMethod("Replace", New System.Type() {GetType(System.Char), GetType(System.Char)}), New System.Linq.Expressions.Expression() {System.Linq.Expressions.Expression.Constant("\"c, GetType(System.Char)), System.Linq.Expressions.Expression.Field(Nothing, GetType(System.IO.Path).GetField("DirectorySeparatorChar", System.Reflection.BindingFlags.[Static] Or System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance))})}), New System.Linq.Expressions.ParameterExpression(-1) {})
+            Return MyBase.RewriteExpressionTree(expressionTree)
 
         End Function
 
@@ -1075,8 +1075,8 @@ Public Class MailbodyGeneratorLegacy_Expressions
         End Function
 
         Friend Function __Expr10GetTree() As System.Linq.Expressions.Expression
-            Dim expressionTreePartForComplexExpression_5C_e4acde9580524bc3bde650610ed9698e As System.Linq.Expressions.Expression(Of System.Func(Of System.Boolean)) = Function() True
-            Return MyBase.RewriteExpressionTree(expressionTreePartForComplexExpression_5C_e4acde9580524bc3bde650610ed9698e)
+            Dim expressionTree As System.Linq.Expressions.Expression(Of System.Func(Of System.Boolean)) = Function() True
+            Return MyBase.RewriteExpressionTree(expressionTree)
 
         End Function
 
@@ -1091,8 +1091,8 @@ Public Class MailbodyGeneratorLegacy_Expressions
         End Function
 
         Friend Function __Expr11GetTree() As System.Linq.Expressions.Expression
-            Dim expressionTreePartForComplexExpression_5C_e7b08d02333040ecb4d61a077137d7f4 As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() Me.____currentDirectory____
-            Return MyBase.RewriteExpressionTree(expressionTreePartForComplexExpression_5C_e7b08d02333040ecb4d61a077137d7f4)
+            Dim expressionTree As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() Me.____currentDirectory____
+            Return MyBase.RewriteExpressionTree(expressionTree)
 
         End Function
 
@@ -1189,8 +1189,8 @@ Public Class MailbodyGeneratorLegacy_Expressions
         End Sub
 
         Friend Function __Expr5GetTree() As System.Linq.Expressions.Expression
-            Dim expressionTreePartForComplexExpression_5C_43a74a6a84c445a59e9e3806b2c21b4d As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() Me.HtmlTable
-            Return MyBase.RewriteExpressionTree(expressionTreePartForComplexExpression_5C_43a74a6a84c445a59e9e3806b2c21b4d)
+            Dim expressionTree As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() Me.HtmlTable
+            Return MyBase.RewriteExpressionTree(expressionTree)
 
         End Function
 
@@ -1216,8 +1216,8 @@ Public Class MailbodyGeneratorLegacy_Expressions
         End Sub
 
         Friend Function __Expr7GetTree() As System.Linq.Expressions.Expression
-            Dim expressionTreePartForComplexExpression_5C_94974701144d4d01a87cf0ba435bb668 As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() Me.out_SuccessBody
-            Return MyBase.RewriteExpressionTree(expressionTreePartForComplexExpression_5C_94974701144d4d01a87cf0ba435bb668)
+            Dim expressionTree As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() Me.out_SuccessBody
+            Return MyBase.RewriteExpressionTree(expressionTree)
 
         End Function
 
@@ -1243,8 +1243,8 @@ Public Class MailbodyGeneratorLegacy_Expressions
         End Sub
 
         Friend Function __Expr9GetTree() As System.Linq.Expressions.Expression
-            Dim expressionTreePartForComplexExpression_5C_68658aabebdb49c9bb749fad93af45d6 As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() Me.out_ExceptionBody
-            Return MyBase.RewriteExpressionTree(expressionTreePartForComplexExpression_5C_68658aabebdb49c9bb749fad93af45d6)
+            Dim expressionTree As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() Me.out_ExceptionBody
+            Return MyBase.RewriteExpressionTree(expressionTree)
 
         End Function
 
@@ -1351,8 +1351,8 @@ Public Class MailbodyGeneratorLegacy_Expressions
 
         Friend Function __Expr4GetTree() As System.Linq.Expressions.Expression
             ' Mirrors __Expr4Get. A change to the null or empty rule has to be made in both.
-            Dim expressionTreePartForComplexExpression_5C_5949794ea090449eae57442828cfc171 As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() If(System.String.IsNullOrEmpty(Me.in_HtmlTable), "", "<br>" + Me.in_HtmlTable)
-            Return MyBase.RewriteExpressionTree(expressionTreePartForComplexExpression_5C_5949794ea090449eae57442828cfc171)
+            Dim expressionTree As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() If(System.String.IsNullOrEmpty(Me.in_HtmlTable), "", "<br>" + Me.in_HtmlTable)
+            Return MyBase.RewriteExpressionTree(expressionTree)
 
         End Function
 
@@ -1375,11 +1375,11 @@ Public Class MailbodyGeneratorLegacy_Expressions
         Friend Function __Expr6GetTree() As System.Linq.Expressions.Expression
             ' Must stay equivalent to __Expr6Get. The text is held twice, here and in the getter,
             ' and both must change together.
-            Dim expressionTreePartForComplexExpression_5C_326faa8d62cb41a5915f15a4a91225b9 As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() ("Vedrørende " + Me.in_ProcessName + "<br><br>Kære " + Me.in_ReceiverName + "<br><br>" + Me.in_SuccessMessage + "<br>" + Me.HtmlTable + "<br>Venlig hilsen<br>TALDAVIO<br><br><font size='2" & _
+            Dim expressionTree As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() ("Vedrørende " + Me.in_ProcessName + "<br><br>Kære " + Me.in_ReceiverName + "<br><br>" + Me.in_SuccessMessage + "<br>" + Me.HtmlTable + "<br>Venlig hilsen<br>TALDAVIO<br><br><font size='2" & _
 "' color='black'><strong>*Denne e-mail er autogenereret og kan ikke besvares. Oplever du fejl, eller ha" & _
 "r du spørgsmål til produktet, kan TALDAVIO support & DevOps team kontaktes på mail: Support@helpdesk.example</strong><" & _
 "/font>")
-            Return MyBase.RewriteExpressionTree(expressionTreePartForComplexExpression_5C_326faa8d62cb41a5915f15a4a91225b9)
+            Return MyBase.RewriteExpressionTree(expressionTree)
 
         End Function
 
@@ -1403,12 +1403,12 @@ Public Class MailbodyGeneratorLegacy_Expressions
 
         Friend Function __Expr8GetTree() As System.Linq.Expressions.Expression
             ' Must stay equivalent to __Expr8Get, for the same reason as the success-body tree.
-            Dim expressionTreePartForComplexExpression_5C_6e2f5cb3906c4393aa1f130eb298c72f As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() ("Vedrørende " + Me.in_ProcessName + "<br><br>Kære " + Me.in_ReceiverName + "<br><br>Processen er fejlet med en ukendt fejl.<br><b" & _
+            Dim expressionTree As System.Linq.Expressions.Expression(Of System.Func(Of System.String)) = Function() ("Vedrørende " + Me.in_ProcessName + "<br><br>Kære " + Me.in_ReceiverName + "<br><br>Processen er fejlet med en ukendt fejl.<br><b" & _
 "r>TALDAVIO's supportteam er underrettet, og kigger på fejlen hurtigst muligt.<br><br>Venlig hilsen<br>TALDAVIO<b" & _
 "r><br><font size='2' color='black'><strong>*Denne e-mail er autogenereret og kan ikke besvare" & _
 "s. Oplever du fejl, eller har du spørgsmål til produktet, kan TALDAVIO support & DevOps team kontaktes på mai" & _
 "l: Support@helpdesk.example</strong></font>")
-            Return MyBase.RewriteExpressionTree(expressionTreePartForComplexExpression_5C_6e2f5cb3906c4393aa1f130eb298c72f)
+            Return MyBase.RewriteExpressionTree(expressionTree)
 
         End Function
 
