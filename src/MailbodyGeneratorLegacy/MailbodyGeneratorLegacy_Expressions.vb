@@ -1360,7 +1360,7 @@ Public Class MailbodyGeneratorLegacy_Expressions
         Public Function __Expr4Get() As System.String
             ' Null and empty both yield "". Otherwise a line break is put in front. Example:
             ' "<table></table>" becomes "<br><table></table>".
-            If((System.String.IsNullOrEmpty(Me.in_HtmlTable)) = True) Then
+            If System.String.IsNullOrEmpty(Me.in_HtmlTable) Then
                 Return ""
             Else
                 Return ("<br>" + Me.in_HtmlTable)
