@@ -1,6 +1,6 @@
 Namespace Tests
 ''' <summary>
-''' Jobs 4 to 6: the compiled-expression root called as a host calls it, matched first, then
+''' The compiled-expression root called as a host calls it, matched first, then
 ''' evaluated from resolved locations or through its expression trees.
 ''' </summary>
 Public Class ExpressionRootTests

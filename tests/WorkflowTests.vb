@@ -1,6 +1,6 @@
 Namespace Tests
 ''' <summary>
-''' Jobs 1 to 3: the workflow run as its host runs it. One class, so no two runs change the current
+''' The workflow run as its host runs it. One class, so no two runs change the current
 ''' directory at once.
 ''' </summary>
 Public Class WorkflowTests
